@@ -1,0 +1,6 @@
+Public Class FrmMensajeError
+
+    Private Sub lnkInstalador_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInstalador.LinkClicked
+        Process.Start("http://descargas.example/instalador.exe")
+    End Sub
+End Class
