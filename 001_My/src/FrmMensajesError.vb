@@ -307,10 +307,10 @@ Public Class FrmMensajesError
     End Sub
 
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
-        ' Hiding keeps the instance and its texts. Load does not run again if the same instance is
-        ' shown later, so the messages are not appended twice. Disposal is left to whoever created
-        ' the form.
-        Me.Hide()
+        ' Closing a modal form keeps the instance and its texts. Load does not run again if the same
+        ' instance is shown later, so the messages are not appended twice. Disposal is left to
+        ' whoever created the form.
+        Me.Close()
     End Sub
 
 End Class

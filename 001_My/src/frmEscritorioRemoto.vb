@@ -431,6 +431,8 @@ Public Class frmEscritorioRemoto
             Dim _bOLPrint As New bOLPrint.bOLPrint(_base64Bytes)
             _bOLPrint.PathAcrobat = _pathAcrobat
             _bOLPrint.SesionBOL = PropiedadesRDP.SesionBOL
+            _bOLPrint.urlServicioWeb = PropiedadesRDP.URLServicioWeb
+            _bOLPrint.versionbOLApp = VersionApp
             ' A new thread is created per job and is a foreground thread by default, so the
             ' process stays alive until the job finishes.
             Dim _hilo As New System.Threading.Thread(AddressOf _bOLPrint.RecibirImpresion)

@@ -75,14 +75,14 @@ Public Class frmMensaje
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
-        ' Hide ends ShowDialog without disposing the form, so Continuar can still be read
-        ' afterwards.
-        Me.Hide()
+        ' Close ends ShowDialog and gives the caller its window back; a modal form is not
+        ' disposed, so Continuar can still be read afterwards.
+        Me.Close()
     End Sub
 
     Private Sub btnContinuar_Click(sender As Object, e As EventArgs) Handles btnContinuar.Click
         _Continuar = True
-        Me.Hide()
+        Me.Close()
     End Sub
 #End Region
 

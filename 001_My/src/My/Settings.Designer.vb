@@ -43,6 +43,24 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8090/bOL.svc")>  _
+        Public ReadOnly Property URLServicioWeb() As String
+            Get
+                Return CType(Me("URLServicioWeb"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("AcroRd32.exe")>  _
+        Public ReadOnly Property PathAcrobat() As String
+            Get
+                Return CType(Me("PathAcrobat"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

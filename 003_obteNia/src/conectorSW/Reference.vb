@@ -23,6 +23,185 @@ Namespace conectorSW
     End Enum
     
     ''' <summary>
+    ''' One event as the service records it. Data members travel by name, in alphabetical order.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="RegistroEvento", [Namespace]:="http://schemas.datacontract.org/2004/07/bOLWS"),  _
+     System.SerializableAttribute()>  _
+    Partial Public Class RegistroEvento
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private AsuntoField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private ElementoRelacionadoField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private FechaEventoField As Date
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SesionField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private TextoField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private TipoEventoField As TipoEvento
+        
+        <Global.System.ComponentModel.BrowsableAttribute(false)>  _
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property Asunto() As String
+            Get
+                Return Me.AsuntoField
+            End Get
+            Set
+                Me.AsuntoField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property ElementoRelacionado() As String
+            Get
+                Return Me.ElementoRelacionadoField
+            End Get
+            Set
+                Me.ElementoRelacionadoField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property FechaEvento() As Date
+            Get
+                Return Me.FechaEventoField
+            End Get
+            Set
+                Me.FechaEventoField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property Sesion() As String
+            Get
+                Return Me.SesionField
+            End Get
+            Set
+                Me.SesionField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property Texto() As String
+            Get
+                Return Me.TextoField
+            End Get
+            Set
+                Me.TextoField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property TipoEvento() As TipoEvento
+            Get
+                Return Me.TipoEventoField
+            End Get
+            Set
+                Me.TipoEventoField = value
+            End Set
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' Details of the remote session that go with its start event.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="RegistroEventoSesionRDP", [Namespace]:="http://schemas.datacontract.org/2004/07/bOLWS"),  _
+     System.SerializableAttribute()>  _
+    Partial Public Class RegistroEventoSesionRDP
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private NombreServidorField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SesionPorGatewayField As Boolean
+        
+        <Global.System.ComponentModel.BrowsableAttribute(false)>  _
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property NombreServidor() As String
+            Get
+                Return Me.NombreServidorField
+            End Get
+            Set
+                Me.NombreServidorField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SesionPorGateway() As Boolean
+            Get
+                Return Me.SesionPorGatewayField
+            End Get
+            Set
+                Me.SesionPorGatewayField = value
+            End Set
+        End Property
+    End Class
+    
+    ''' <summary>
+    ''' Answer of the print-installation operations; no member of it is read here.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="ConfiguracionImpresion", [Namespace]:="http://schemas.datacontract.org/2004/07/bOLWS"),  _
+     System.SerializableAttribute()>  _
+    Partial Public Class ConfiguracionImpresion
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <Global.System.ComponentModel.BrowsableAttribute(false)>  _
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+    End Class
+    
+    ''' <summary>
     ''' ConfigurationName must equal the contract attribute of the client endpoint in configuration,
     ''' or the proxy cannot find its endpoint.
     ''' </summary>

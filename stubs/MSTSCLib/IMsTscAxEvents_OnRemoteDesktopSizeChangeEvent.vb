@@ -1,0 +1,5 @@
+' Stand-in for the Remote Desktop ActiveX control (COM, Windows only): see README.md.
+Namespace AxMSTSCLib
+    Public Class IMsTscAxEvents_OnRemoteDesktopSizeChangeEvent
+    End Class
+End Namespace
