@@ -5,9 +5,10 @@ Imports System.Xml.Serialization
 
 ''' <summary>
 ''' Answers the operations that bOLApp calls with the sessions of sesiones.xml, and writes each event
-''' it receives, one line each, to standard output and to the events file.
+''' it receives, one line each, to standard output and to the events file. Calls are served on the
+''' host's own threads, whatever thread opened it.
 ''' </summary>
-<ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single)> _
+<ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single, UseSynchronizationContext:=False)> _
 Public Class ServicioBOL
     Implements conectorSW.IbOL
 
