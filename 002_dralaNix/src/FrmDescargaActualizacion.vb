@@ -70,7 +70,7 @@ Public Class FrmDescargaActualizacion
             For Each fichero As String In _colaInstalacion
                 Process.Start(New ProcessStartInfo(fichero))
             Next fichero
-            Application.Exit()
+            End
         End If
 
         If Not e.Cancelled Then
