@@ -1,13 +1,12 @@
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Runtime.ExceptionServices
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Lo que comparten las pruebas: el servicio web de sustitución, los eventos que registra, el hilo
-''' gráfico en el que corren los formularios y los diálogos que aparecen en él.
+''' Lo que comparten las pruebas: el servicio web de sustitución, los eventos que registra, el
+''' proceso en el que corre cada prueba con formularios y los diálogos que aparecen en ella.
 ''' </summary>
 Friend Module Entorno
 
@@ -63,29 +62,55 @@ Friend Module Entorno
     End Sub
 
     ''' <summary>
-    ''' Ejecuta la prueba en un hilo STA propio, donde los formularios tienen su bucle de mensajes, y
-    ''' devuelve lo que escribió en la salida estándar.
+    ''' Cada prueba con formularios corre en su propio proceso (Pruebas.exe, ver Ayudante), en su hilo
+    ''' principal, como el programa: Windows Forms de Mono no atiende bien un bucle de mensajes tras
+    ''' otro en un mismo proceso. En xunit la ejecuta así, comprueba que pasó y devuelve True; en el
+    ''' proceso de la prueba devuelve False, para que la prueba siga.
+    ''' </summary>
+    Friend Function EnSuProceso(ByVal prueba As Reflection.MethodBase, ByVal ParamArray argumentos() As Object) As Boolean
+        If Environment.GetEnvironmentVariable("PRUEBA_METODO") IsNot Nothing Then Return False
+        Dim codigo As Integer
+        Dim salida As String = Ejecutar("PRUEBA_METODO", prueba.DeclaringType.FullName & "." & prueba.Name & vbTab & String.Join(vbTab, argumentos), String.Empty, codigo)
+        Assert.True(codigo = 0, salida)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Arranca "Pruebas.exe argumentos" con la variable de entorno dada y devuelve su salida y la de lo
+    ''' que arranque.
+    ''' </summary>
+    Friend Function Ejecutar(ByVal variable As String, ByVal valor As String, ByVal argumentos As String, Optional ByRef codigo As Integer = 0) As String
+        Dim inicio As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Pruebas.exe"), argumentos)
+        inicio.UseShellExecute = False
+        inicio.RedirectStandardOutput = True
+        inicio.RedirectStandardError = True
+        inicio.EnvironmentVariables(variable) = valor
+        Using proceso As Process = Process.Start(inicio)
+            Dim errores = proceso.StandardError.ReadToEndAsync()
+            Dim salida = proceso.StandardOutput.ReadToEndAsync()
+            If Not proceso.WaitForExit(90000) Then proceso.Kill()
+            Assert.True(proceso.HasExited AndAlso salida.Wait(30000), "Pruebas.exe no terminó")
+            codigo = proceso.ExitCode
+            Return salida.Result & errores.Result
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Ejecuta la parte de la prueba con formularios y devuelve lo que escribió en la salida estándar,
+    ''' que también pasa a la salida del proceso.
     ''' </summary>
     Friend Function EnHiloGrafico(ByVal prueba As Action) As String
-        ' El servicio se abre fuera del hilo gráfico: WCF atendería sus llamadas en él.
+        ' El servicio se abre antes que los formularios, fuera de su contexto de sincronización.
         Assert.NotNull(UrlServicio)
-        Dim fallo As ExceptionDispatchInfo = Nothing
         Dim salida As New StringWriter()
         Dim anterior As TextWriter = Console.Out
         Console.SetOut(TextWriter.Synchronized(salida))
-        Dim hilo As New Thread(Sub()
-                                   Try
-                                       prueba()
-                                   Catch ex As Exception
-                                       fallo = ExceptionDispatchInfo.Capture(ex)
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        Dim terminado As Boolean = hilo.Join(60000)
-        Console.SetOut(anterior)
-        Assert.True(terminado, "La prueba no terminó en 60 s")
-        If fallo IsNot Nothing Then fallo.Throw()
+        Try
+            prueba()
+        Finally
+            Console.SetOut(anterior)
+            anterior.Write(salida.ToString())
+        End Try
         Return salida.ToString()
     End Function
 

@@ -19,6 +19,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub EscritorioPorVPN_ConectaALaIPConLaContrasenaYElTamanoDeLaSesion()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         VaciarEventos()
         EventosRDP("desconexion 1")
         Dim titulo As String = Nothing, clave As String = Nothing, tamano As Size
@@ -46,6 +47,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub EscritorioSinVPN_ConPermiso_ConectaPorElGateway()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         VaciarEventos()
         EventosRDP("desconexion 1")
         Dim titulo As String = Nothing, credenciales As String = Nothing
@@ -69,6 +71,7 @@ Public Class PruebasbOLApp
     <InlineData(False)>
     <InlineData(True)>
     Public Sub EscritorioSinVPNNiPermiso_PreguntaAntesDeConectar(ByVal continuar As Boolean)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), continuar) Then Return
         EventosRDP("desconexion 1")
         Dim aviso As String = Nothing
         Dim salida As String = EnHiloGrafico(Sub()
@@ -89,6 +92,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub PantallaCompleta_CubreLaPantalla_SeMinimizaYSeRestaura()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         EventosRDP("minimizar", "salirpantallacompleta", "desconexion 1")
         Dim completa, restaurada, minimizada As Boolean
         Dim alto As Integer = -1
@@ -120,6 +124,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub Desconexion260_ReintentaUnaVezYLaSegundaCierra()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         VaciarEventos()
         EventosRDP("desconexion 260")
         Dim salida As String = EnHiloGrafico(Sub() Application.Run(Iniciar("escritorio")))
@@ -129,9 +134,10 @@ Public Class PruebasbOLApp
     End Sub
 
     <Theory>
-    <InlineData("2", Nothing)>
+    <InlineData("2", "")>
     <InlineData("2308", "Existe un problema con el servidor rds01.bol.example (Socket cerrado). Consulte con su administrador.")>
     Public Sub DesconexionDelEscritorio_CierraYSoloExplicaLasInesperadas(ByVal codigo As String, ByVal descripcion As String)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), codigo, descripcion) Then Return
         VaciarEventos()
         EventosRDP("desconexion " & codigo)
         Dim mostrado As String = Nothing
@@ -146,9 +152,9 @@ Public Class PruebasbOLApp
                           cerrado = frm.IsDisposed
                       End Sub)
         Assert.True(cerrado)
-        If descripcion Is Nothing Then
+        If descripcion = String.Empty Then
             Assert.Null(mostrado)
-            Assert.Empty(Eventos("Asunto=Desconexión inesperada"))
+            Assert.DoesNotContain("Asunto=Desconexión inesperada", File.ReadAllText(FicheroEventos))
         Else
             Assert.Equal(codigo & "|" & descripcion, mostrado)
             Assert.Contains("Error: " & codigo & ".", Eventos("Sesion=escritorio | TipoEvento=ErrorPrograma | Asunto=Desconexión inesperada").Single())
@@ -157,6 +163,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub AplicacionPublicada_ArrancaElProgramaSeOcultaYExplicaLaDesconexion()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         EventosRDP("desconexion 3 9")
         Dim modoRemoteApp, ocultaTrasResultado As Boolean
         Dim mostrado As String = Nothing
@@ -180,6 +187,7 @@ Public Class PruebasbOLApp
 
     <Fact>
     Public Sub Impresion_PorElCanalBOLPR_LlegaAAcrobatYLoQueNoEsBase64SeRegistraComoError()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
         VaciarEventos()
         EventosRDP("datos BOLPR " & Convert.ToBase64String(Pdf), "datos BOLPR esto no es base64", "desconexion 1")
         Dim salida As String = EnHiloGrafico(Sub() Application.Run(Iniciar("escritorio")))
@@ -194,6 +202,7 @@ Public Class PruebasbOLApp
     <InlineData("escritorio 99", False)>
     <InlineData("escritorio", True)>
     Public Sub PeticionQueNoSePuedeAtender_MuestraErrorGeneral(ByVal argumentos As String, ByVal sinServicio As Boolean)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), argumentos, sinServicio) Then Return
         Dim aviso As String = Nothing
         Dim formulario As Form = Nothing
         EnHiloGrafico(Sub()
@@ -217,6 +226,7 @@ Public Class PruebasbOLApp
     <InlineData("4711", False, False, False, "4711", "Actualmente no tiene conexión con Brilenor y no tiene permiso para conectarse desde fuera de su red habitual. |Error sin información adicional")>
     Public Sub FrmMensajesError_ExplicaCadaCodigo(ByVal codigo As String, ByVal appPublicada As Boolean, ByVal tieneConexion As Boolean,
                                                   ByVal permisoRedExterna As Boolean, ByVal codigoMostrado As String, ByVal causa As String)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), codigo, appPublicada, tieneConexion, permisoRedExterna, codigoMostrado, causa) Then Return
         VaciarEventos()
         Dim parametros As New ParametrosRDP
         parametros.Servidor = "rds01.bol.example"

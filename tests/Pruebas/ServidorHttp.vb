@@ -11,6 +11,10 @@ Friend Class ServidorHttp
     Friend ReadOnly Url As String
     Friend ReadOnly Ficheros As New Dictionary(Of String, Byte())
     Friend ReadOnly Peticiones As New Dictionary(Of String, Integer)
+    ''' <summary>
+    ''' Milisegundos que espera antes de responder, para ver lo que se muestra mientras tanto.
+    ''' </summary>
+    Friend Retraso As Integer
 
     Friend Sub New(ByVal puerto As Integer)
         Url = String.Format("http://127.0.0.1:{0}/", puerto)
@@ -31,6 +35,7 @@ Friend Class ServidorHttp
         SyncLock Peticiones
             Peticiones(ruta) = If(Peticiones.ContainsKey(ruta), Peticiones(ruta), 0) + 1
         End SyncLock
+        Threading.Thread.Sleep(Retraso)
         Dim datos As Byte() = Nothing
         If Ficheros.TryGetValue(ruta, datos) Then
             contexto.Response.ContentLength64 = datos.Length
