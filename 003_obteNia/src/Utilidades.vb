@@ -32,6 +32,10 @@ Public Class Utilidades
 
     Private Shared Function Enviar(ByVal url As String, ByVal evento As EventobOLApp, ByVal operacion As Func(Of conectorSW.IbOL, conectorSW.RegistroEvento, Boolean)) As Boolean
         Dim canal As ICommunicationObject = Nothing
+        ' Sin el contexto de sincronización del formulario que llama: con él, el cliente WCF de Mono
+        ' se queda a veces esperando la respuesta hasta agotar el tiempo de envío (un minuto).
+        Dim contexto As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         Try
             Dim registro As New conectorSW.RegistroEvento
             registro.Sesion = evento.Sesion
@@ -54,6 +58,7 @@ Public Class Utilidades
             Return False
         Finally
             If canal IsNot Nothing Then canal.Abort()
+            Threading.SynchronizationContext.SetSynchronizationContext(contexto)
         End Try
     End Function
 
