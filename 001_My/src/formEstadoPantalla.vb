@@ -53,6 +53,8 @@ Public Class formEstadoPantalla
             targetForm.WindowState = FormWindowState.Minimized
         Else
             targetForm.WindowState = FormWindowState.Minimized
+            ' Sin Save (nunca en pantalla completa) no hay estado que restaurar.
+            If Me.bounds.IsEmpty Then Return
             targetForm.FormBorderStyle = Me.brdStyle
             targetForm.TopMost = Me.topMost
             targetForm.Bounds = Me.bounds

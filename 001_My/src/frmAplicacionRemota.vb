@@ -66,8 +66,9 @@ Public Partial Class frmAplicacionRemota
         End Set
     End Property
     ''' <summary>
-    ''' Returns True when the check URL answers or the server answers a ping. Any exception,
-    ''' including a timeout, counts as having no connection.
+    ''' Returns True when the check URL answers or the server answers a ping. A check URL that
+    ''' does not answer (an HTTP error, a timeout) leads to the ping; any other exception counts as
+    ''' having no connection.
     ''' </summary>
     Private Function CompruebaConexionBrilenor(ByVal ipservidor As String, ByVal urlComprobacionVPN As String) As Boolean
         Try
@@ -80,8 +81,14 @@ Public Partial Class frmAplicacionRemota
             ' the network is unreachable.
             request.Timeout = 1000
 
-            Dim res As HttpWebResponse = request.GetResponse
-            Dim statusCode As Integer = res.StatusCode
+            Dim statusCode As Integer = 0
+            Try
+                Using res As HttpWebResponse = request.GetResponse
+                    statusCode = res.StatusCode
+                End Using
+            Catch ex As WebException
+                ' Sin respuesta de la URL: statusCode 0, se prueba con ping.
+            End Try
             ' Status codes 100 to 399 count as reachable.
             If statusCode >= 100 AndAlso statusCode < 400 Then
                 Return True
@@ -135,6 +142,7 @@ Public Partial Class frmAplicacionRemota
                 ' If the user continues, the direct connection to IpServidor is kept.
                 If Not frm.Continuar Then
                     Me.Close()
+                    Exit Sub
                 End If
             End If
 
@@ -231,6 +239,9 @@ Public Partial Class frmAplicacionRemota
             objevento.ElementoRelacionado = Me.PropiedadesRDP.SesionBOL
             objevento.TipoEvento = "Error"
             obteNia.Utilidades.RegistrarEvento(Me.PropiedadesRDP.URLServicioWeb, objevento)
+            Dim frmError As New frmMensaje("errorgeneral", Me.PropiedadesRDP.Servidor, Me.PropiedadesRDP.SesionBOL)
+            frmError.ShowDialog()
+            Me.Close()
         End Try
     End Sub
     Private Sub rdpclient_OnChannelReceivedData(ByVal sender As Object, ByVal e As AxMSTSCLib.IMsTscAxEvents_OnChannelReceivedDataEvent) Handles rdpclient.OnChannelReceivedData

@@ -115,11 +115,17 @@ Public Class frmEscritorioRemoto
             peticionURL = System.Net.WebRequest.Create(urlComprobacionVPN + "/ping.jpg")
             peticionURL.Method = "HEAD"
             ' Value in milliseconds. The probe runs on the UI thread while connecting, so the form
-            ' can stall up to this long per call.
+            ' can stall up to this long per call, and the ping's half second more when the URL fails.
             peticionURL.Timeout = 1000
 
             Dim _responseStatus As System.Net.HttpStatusCode
-            _responseStatus = CType(peticionURL.GetResponse(), System.Net.HttpWebResponse).StatusCode
+            Try
+                Using _respuesta As System.Net.HttpWebResponse = CType(peticionURL.GetResponse(), System.Net.HttpWebResponse)
+                    _responseStatus = _respuesta.StatusCode
+                End Using
+            Catch ex As System.Net.WebException
+                ' URL inaccesible, con error o sin respuesta a tiempo: sin estado, se intenta con ping.
+            End Try
 
             ' Any status from 100 to 399 counts as reachable, redirects included.
             If _responseStatus >= 100 AndAlso _responseStatus < 400 Then
@@ -130,14 +136,12 @@ Public Class frmEscritorioRemoto
                     'intentamos también con ping
                     Return True
                 Else
-                    ' Any exception, including a timeout, also ends here with False through the
-                    ' Catch.
                     Return False
                 End If
 
             End If
         Catch ex As System.Exception
-            'URL inaccesible o error en el parseo'
+            'error en el parseo de la URL o en el ping'
             Return False
         End Try
     End Function
@@ -185,6 +189,7 @@ Public Class frmEscritorioRemoto
                     ' Continuar is True only if the user pressed the continue button.
                     If frmMnsjSinPermisos.Continuar = False Then
                         Me.Close()
+                        Exit Sub
                     End If
                 Else
                     Me.Text = String.Format("Brilenor OnLine App (Versión {0}) - Acceso vía VPN", VersionApp)
@@ -304,6 +309,9 @@ Public Class frmEscritorioRemoto
             _evento.ElementoRelacionado = PropiedadesRDP.SesionBOL
             _evento.TipoEvento = "Error"
             obteNia.Utilidades.RegistrarEvento(PropiedadesRDP.URLServicioWeb, _evento)
+            Dim _frmError As New frmMensaje("errorgeneral", PropiedadesRDP.Servidor, PropiedadesRDP.SesionBOL)
+            _frmError.ShowDialog()
+            Me.Close()
 
             Exit Sub
         End Try

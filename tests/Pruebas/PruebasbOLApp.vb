@@ -38,7 +38,7 @@ Public Class PruebasbOLApp
             Assert.True(vpn.Peticiones.ContainsKey("/ping.jpg"))
         End Using
         Assert.Equal(Version & " - Acceso vía VPN", titulo)
-        Assert.Contains("RDP conectar: servidor=127.0.0.1 gateway= usuario=BOL\usuario1", salida)
+        Assert.Contains("RDP conectar: servidor=203.0.113.10 gateway= usuario=BOL\usuario1", salida)
         Assert.Equal("Contraseña1", clave)
         Assert.Equal(New Size(1024, 768), tamano)
         Dim inicio As String = Eventos("Sesion=escritorio | TipoEvento=Info | Asunto=Sesión RDP iniciada").Single()
@@ -67,15 +67,42 @@ Public Class PruebasbOLApp
         Assert.Contains("SesionPorGateway=True", Eventos("Sesion=escritorio | TipoEvento=Info | Asunto=Sesión RDP iniciada").Single())
     End Sub
 
+    ''' <summary>
+    ''' Si la URL de comprobación da error pero el servidor responde al ping, se entra por la VPN.
+    ''' </summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub EscritorioSinVPNNiPermiso_PreguntaAntesDeConectar(ByVal continuar As Boolean)
-        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), continuar) Then Return
+    <InlineData("escritorio")>
+    <InlineData("aplicacion")>
+    Public Sub ComprobacionConError_ServidorQueRespondeAlPing_ConectaPorVPN(ByVal sesion As String)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), sesion) Then Return
+        EventosRDP("desconexion 1")
+        Dim salida As String
+        Using vpn As New ServidorHttp(8091)
+            salida = EnHiloGrafico(Sub()
+                                       Dim frm As Form = Iniciar(sesion, "7")
+                                       CObj(frm).PropiedadesRDP.IpServidor = "127.0.0.1"
+                                       Application.Run(frm)
+                                   End Sub)
+            Assert.True(vpn.Peticiones.ContainsKey("/ping.jpg"))
+        End Using
+        Assert.Contains("RDP conectar: servidor=127.0.0.1 gateway= usuario=BOL\usuario1", salida)
+    End Sub
+
+    ''' <summary>
+    ''' Sin VPN ni permiso se pregunta; con Salir no se conecta ni se registra un error.
+    ''' </summary>
+    <Theory>
+    <InlineData("sinpermisos", False)>
+    <InlineData("sinpermisos", True)>
+    <InlineData("aplicacion", False)>
+    Public Sub SinVPNNiPermiso_PreguntaAntesDeConectar(ByVal sesion As String, ByVal continuar As Boolean)
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod(), sesion, continuar) Then Return
+        VaciarEventos()
         EventosRDP("desconexion 1")
         Dim aviso As String = Nothing
         Dim salida As String = EnHiloGrafico(Sub()
-                                                 Dim frm As frmEscritorioRemoto = Iniciar("sinpermisos")
+                                                 Dim frm As Form = Iniciar(sesion)
+                                                 CObj(frm).PropiedadesRDP.TienePermisoRedExterna = False
                                                  AlAparecer(Of frmMensaje)(Sub(f)
                                                                                aviso = f.lblErrorGeneral.Text
                                                                                If continuar Then f.btnContinuar.PerformClick() Else f.btnAceptar.PerformClick()
@@ -84,9 +111,10 @@ Public Class PruebasbOLApp
                                              End Sub)
         Assert.Equal("Permisos insuficientes", aviso)
         If continuar Then
-            Assert.Contains("RDP conectar: servidor=127.0.0.1 gateway= usuario=BOL\usuario2", salida)
+            Assert.Contains("RDP conectar: servidor=203.0.113.10 gateway= usuario=BOL\usuario2", salida)
         Else
             Assert.DoesNotContain("RDP conectar", salida)
+            Assert.DoesNotContain("Asunto=Error al iniciar sesión", File.ReadAllText(FicheroEventos))
         End If
     End Sub
 
@@ -120,6 +148,19 @@ Public Class PruebasbOLApp
         Assert.True(minimizada, "minimizada")
         ' La sesión no escribe TamanoPantalla: el control se queda con su tamaño.
         Assert.Equal(0, alto)
+    End Sub
+
+    <Fact>
+    Public Sub Minimizar_FueraDePantallaCompleta_ConservaElBorde()
+        If EnSuProceso(Reflection.MethodBase.GetCurrentMethod()) Then Return
+        EventosRDP("minimizar", "desconexion 1")
+        Dim borde As FormBorderStyle = FormBorderStyle.None
+        EnHiloGrafico(Sub()
+                          Dim frm As frmEscritorioRemoto = Iniciar("escritorio")
+                          AddHandler frm.rdpclient.OnRequestContainerMinimize, Sub() borde = frm.FormBorderStyle
+                          Application.Run(frm)
+                      End Sub)
+        Assert.Equal(FormBorderStyle.Sizable, borde)
     End Sub
 
     <Fact>
