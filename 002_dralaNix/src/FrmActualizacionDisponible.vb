@@ -13,7 +13,7 @@ Public Class FrmActualizacionDisponible
     Private Sub RevisarVersion()
         Try
             Dim PathAppdralaNix As String = String.Empty
-            If Environment.GetCommandLineArgs.Length > 1 Then
+            If Environment.GetCommandLineArgs.Length > 2 Then
                 argumentobOLApp = Environment.GetCommandLineArgs(1)
                 urlXMLVersion = Environment.GetCommandLineArgs(2)
             End If
@@ -21,6 +21,7 @@ Public Class FrmActualizacionDisponible
             If String.IsNullOrEmpty(urlXMLVersion) Then
                 FrmMensajeError.ShowDialog()
                 Me.Close()
+                Exit Sub
             End If
 
             If String.IsNullOrEmpty(PathAppdralaNix) OrElse Not File.Exists(PathAppdralaNix) Then
@@ -37,7 +38,8 @@ Public Class FrmActualizacionDisponible
                 Me.Close()
             End If
         Catch ex As Exception
-
+            FrmMensajeError.ShowDialog()
+            Me.Close()
         End Try
     End Sub
 
@@ -59,6 +61,7 @@ Public Class FrmActualizacionDisponible
             Else
                 Return Nothing
             End If
+            rp.Close()
 
             Dim nodelist As XmlNodeList = doc.SelectNodes("versionactual")
 
@@ -111,6 +114,7 @@ Public Class FrmActualizacionDisponible
                 oVersionNVA = Nothing
             End If
         Catch exp As Exception
+            oVersionNVA = Nothing
         End Try
         Return oVersionNVA
     End Function

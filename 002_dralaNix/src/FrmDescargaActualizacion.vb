@@ -66,7 +66,7 @@ Public Class FrmDescargaActualizacion
             Return
         End If
 
-        If _esInstalador AndAlso _colaInstalacion.Count > 0 Then
+        If _esInstalador AndAlso _colaInstalacion.Count > 0 AndAlso Not _colaDescargas.Any Then
             For Each fichero As String In _colaInstalacion
                 Process.Start(New ProcessStartInfo(fichero))
             Next fichero
@@ -104,7 +104,10 @@ Public Class FrmDescargaActualizacion
             btnCerrar.Visible = True
 
         Catch ex As Exception
-
+            lblDescargando.Text = "Ha ocurrido un error al instalar las actualizaciones. Si el problema persiste consulte con su administrador"
+            lblDescargando.ForeColor = System.Drawing.Color.Red
+            barraProgreso.Visible = False
+            btnCerrar.Visible = True
         End Try
 
     End Sub

@@ -10,10 +10,13 @@ Module Ayudante
     Function Main(ByVal args() As String) As Integer
         Dim prueba As String = Environment.GetEnvironmentVariable("PRUEBA_METODO")
         If prueba IsNot Nothing Then Return EjecutarPrueba(prueba.Split(CChar(vbTab)))
-        Select Case Environment.GetEnvironmentVariable("PRUEBA_DRALANIX")
+        Dim caso As String = Environment.GetEnvironmentVariable("PRUEBA_DRALANIX")
+        Select Case caso
             Case "ver"
                 AlVerVersion(Sub(f) f.Close())
-            Case "actualizar"
+            Case "actualizar", "bloqueado"
+                ' "bloqueado": el fichero de la carpeta queda abierto sin compartir, y no se puede copiar encima.
+                If caso = "bloqueado" Then File.Open(Path.Combine(Application.StartupPath, "prueba_bloqueado.txt"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
                 AnotarDescarga()
                 AlVerVersion(Sub(f)
                                  AlAparecer(Of dralaNix.FrmDescargaActualizacion)(Function(d) d.btnCerrar.Visible,

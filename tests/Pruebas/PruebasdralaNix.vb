@@ -50,17 +50,25 @@ Public Class PruebasdralaNix
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Actualizar_FicheroQueNoSePuedeDescargar_MuestraElErrorEnRojo()
+    ''' <summary>
+    ''' Un fichero que no se puede descargar, o que no se puede copiar porque el de la carpeta está
+    ''' bloqueado (ver Ayudante).
+    ''' </summary>
+    <Theory>
+    <InlineData("actualizar", "no_existe.txt", "Ha ocurrido un error al iniciar la descarga.")>
+    <InlineData("bloqueado", "prueba_bloqueado.txt", "Ha ocurrido un error al instalar las actualizaciones.")>
+    Public Sub Actualizar_FicheroQueNoSePuedeDescargarNiCopiar_MuestraElErrorEnRojo(ByVal caso As String, ByVal fichero As String, ByVal mensaje As String)
         Using web As New ServidorHttp(PuertoLibre())
-            web.Ficheros("/version.xml") = Xml("9.9.9", "no", web.Url & "no_existe.txt")
-            Dim salida As String = Ejecutar("actualizar", "escritorio " & web.Url & "version.xml")
-            Assert.Contains("final=Ha ocurrido un error al iniciar la descarga. Si el problema persiste consulte con su administrador|Red", salida)
+            web.Ficheros("/version.xml") = Xml("9.9.9", "no", web.Url & fichero)
+            web.Ficheros("/prueba_bloqueado.txt") = Text.Encoding.ASCII.GetBytes("nuevo")
+            Dim salida As String = Ejecutar(caso, "escritorio " & web.Url & "version.xml")
+            Assert.Contains("final=" & mensaje & " Si el problema persiste consulte con su administrador|Red", salida)
         End Using
     End Sub
 
     ''' <summary>
-    ''' Solo "si" y "sí" hacen de la descarga un instalador, que se arranca; con otro valor se copia.
+    ''' Solo "si" y "sí" hacen de la descarga un instalador: se arranca cada fichero una vez descargados
+    ''' todos. Con otro valor se copian.
     ''' </summary>
     <Theory>
     <InlineData("si", True)>
@@ -68,11 +76,12 @@ Public Class PruebasdralaNix
     <InlineData("SI", False)>
     Public Sub Actualizar_ConInstalador_LoArrancaYTermina(ByVal instalador As String, ByVal seArranca As Boolean)
         Using web As New ServidorHttp(PuertoLibre())
-            web.Ficheros("/version.xml") = Xml("9.9.9", instalador, web.Url & "instalador_prueba.exe")
+            web.Ficheros("/version.xml") = Xml("9.9.9", instalador, web.Url & "instalador_prueba.exe", web.Url & "instalador_prueba2.exe")
             ' El instalador de la prueba es el Acrobat sustituto: sin argumentos dice cómo se usa.
             web.Ficheros("/instalador_prueba.exe") = File.ReadAllBytes(Path.Combine(Carpeta, "AcroRd32.exe"))
+            web.Ficheros("/instalador_prueba2.exe") = web.Ficheros("/instalador_prueba.exe")
             Dim salida As String = Ejecutar("actualizar", "escritorio " & web.Url & "version.xml")
-            Assert.Equal(seArranca, salida.Contains("Uso: AcroRd32.exe"))
+            Assert.Equal(If(seArranca, 2, 0), salida.Split(New String() {"Uso: AcroRd32.exe"}, StringSplitOptions.None).Length - 1)
             Assert.Equal(Not seArranca, salida.Contains("final=Actualización finalizada|"))
         End Using
     End Sub
