@@ -297,7 +297,7 @@ Public Partial Class frmAplicacionRemota
                 ExtendedDisconnectReasonCode.exDiscReasonLogoffByUser
                 Me.Close()
             Case Else
-                Dim frm As New FrmMensajesError(CStr(CType(sender, AxMSTSCLib.AxMsRdpClient7NotSafeForScripting).ExtendedDisconnectReason), Me.PropiedadesRDP, Me.TieneConexionBrilenor, True)
+                Dim frm As New FrmMensajesError(CStr(reason), Me.PropiedadesRDP, Me.TieneConexionBrilenor, True)
                 frm.ShowDialog()
                 Me.Close()
         End Select

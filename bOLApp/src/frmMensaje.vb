@@ -65,7 +65,7 @@ Public Class frmMensaje
 #End Region
 
 #Region "Eventos"
-    Private Sub FrmMensajesError_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmMensaje_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' An exception here is swallowed, and the designer's placeholder texts stay visible.
         Try
             MostrarDescripcionError(_codigoError, _servidorConexion)
