@@ -12,7 +12,7 @@ Public Class FrmActualizacionDisponible
 
     Private Sub RevisarVersion()
         Try
-            Dim PathAppdralaNix As String = String.Empty
+            Dim PathbOLApp As String = String.Empty
             If Environment.GetCommandLineArgs.Length > 2 Then
                 argumentobOLApp = Environment.GetCommandLineArgs(1)
                 urlXMLVersion = Environment.GetCommandLineArgs(2)
@@ -24,14 +24,14 @@ Public Class FrmActualizacionDisponible
                 Exit Sub
             End If
 
-            If String.IsNullOrEmpty(PathAppdralaNix) OrElse Not File.Exists(PathAppdralaNix) Then
-                PathAppdralaNix = Path.Combine(Application.StartupPath, "bOLApp.exe")
+            If String.IsNullOrEmpty(PathbOLApp) OrElse Not File.Exists(PathbOLApp) Then
+                PathbOLApp = Path.Combine(Application.StartupPath, "bOLApp.exe")
             End If
 
-            If File.Exists(PathAppdralaNix) Then
-                Dim info As FileVersionInfo = FileVersionInfo.GetVersionInfo(PathAppdralaNix)
+            If File.Exists(PathbOLApp) Then
+                Dim info As FileVersionInfo = FileVersionInfo.GetVersionInfo(PathbOLApp)
                 versionInstalada = info.ProductVersion
-                pathAplicacion = Path.GetDirectoryName(PathAppdralaNix)
+                pathAplicacion = Path.GetDirectoryName(PathbOLApp)
                 PrepararPantallaActualizacion()
             Else
                 FrmMensajeError.ShowDialog()

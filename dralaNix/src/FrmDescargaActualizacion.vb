@@ -42,7 +42,6 @@ Public Class FrmDescargaActualizacion
     Private Function ObtenerNombreFichero(ByVal ficheroRemotoDescarga As String) As String
 
         Try
-            Dim rutaRemota As String = String.Empty
             Dim uriRemoto As New Uri(ficheroRemotoDescarga)
             Return Path.GetFileName(uriRemoto.LocalPath)
 
